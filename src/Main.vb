@@ -125,13 +125,15 @@ Public Class Main
         Else
             KaniElm.Level = MSApp.ActiveDesignFile.Levels.Item(My.Settings.Level)
 
-            ' Values other than ByCell or ByLevel leave the color as created. Line style and
-            ' weight below work the same way.
+            ' Any other value is a colour number. Line style and weight below work the same way,
+            ' the line style by its name in the design.
             Select Case My.Settings.Color
                 Case "ByCell"
                     KaniElm.Color = MSApp.ByCellColor
                 Case "ByLevel"
                     KaniElm.Color = MSApp.ByLevelColor
+                Case Else
+                    KaniElm.Color = CType(My.Settings.Color, Integer)
             End Select
 
             Select Case My.Settings.LStyle
@@ -139,6 +141,8 @@ Public Class Main
                     KaniElm.LineStyle = MSApp.ByCellLineStyle
                 Case "ByLevel"
                     KaniElm.LineStyle = MSApp.ByLevelLineStyle
+                Case Else
+                    KaniElm.LineStyle = MSApp.ActiveDesignFile.LineStyles.Item(My.Settings.LStyle)
             End Select
 
             Select Case My.Settings.Weight
@@ -146,14 +150,18 @@ Public Class Main
                     KaniElm.LineWeight = MSApp.ByCellLineWeight
                 Case "ByLevel"
                     KaniElm.LineWeight = MSApp.ByLevelLineWeight
+                Case Else
+                    KaniElm.LineWeight = CType(My.Settings.Weight, Integer)
             End Select
 
-            ' Any other fill color setting leaves ColorInt at 0.
+            ' Any other fill color setting is a colour number.
             Select Case My.Settings.FillColor
                 Case "ByCell"
                     ColorInt = MSApp.ByCellColor
                 Case "ByLevel"
                     ColorInt = MSApp.ByLevelColor
+                Case Else
+                    ColorInt = CType(My.Settings.FillColor, Integer)
             End Select
 
             ' These strings must match the stored setting exactly. Any other value means no fill.

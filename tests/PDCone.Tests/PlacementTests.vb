@@ -26,4 +26,21 @@ Public Class PlacementTests
         Assert.Equal(Expected, Centres(PlaceOn(Records, Space)))
     End Sub
 
+    <Theory>
+    <InlineData(False, "B 7 S2 3 1 5")>
+    <InlineData(True, "A ByLevel S1 ByCell 2 9")>
+    Public Sub CirclesCarryTheChosenOrTheActiveSymbology(ByVal IsActive As Boolean, ByVal Expected As String)
+        Saved.IsActive = IsActive
+        Saved.Level = "B"
+        Saved.Color = "7"
+        Saved.LStyle = "S2"
+        Saved.Weight = "3"
+        Saved.FillMode = "べた塗り"
+        Saved.FillColor = "5"
+        Using Form = Open("level A;level B;style S1;style S2;active A ByLevel S1 ByCell 2 9;line 0,0 2,0")
+            Dim Placed = Circles(Place(Form))
+            Assert.NotEmpty(Placed)
+            Assert.All(Placed, Sub(c) Assert.Equal(Expected, String.Join(" ", c.Skip(2))))
+        End Using
+    End Sub
 End Class

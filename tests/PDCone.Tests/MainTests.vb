@@ -33,4 +33,11 @@ Public Class MainTests
             Assert.False(Saved.TopMost)
         End Using
     End Sub
+
+    ' ヘルプ opens Torisetsu.pdf in the program's folder.
+    <Fact>
+    Public Sub TheManualStandsBesideTheProgram()
+        Dim Folder As String = IO.Path.GetDirectoryName(New Uri(GetType(PD_Cone.Main).Assembly.CodeBase).LocalPath)
+        Assert.StartsWith("%PDF", IO.File.ReadAllText(IO.Path.Combine(Folder, "Torisetsu.pdf")))
+    End Sub
 End Class

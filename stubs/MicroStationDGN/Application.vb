@@ -6,8 +6,10 @@ Imports System.Globalization
 Imports System.IO
 
 Public Class Application
-    Public ReadOnly ByLevelColor As Integer = -1, ByCellColor As Integer = -2
-    Public ReadOnly ByLevelLineWeight As Integer = -1, ByCellLineWeight As Integer = -2
+    ' The by-level and by-cell values of colours and weights.
+    Friend Const ByLevel As Integer = -1, ByCell As Integer = -2
+    Public ReadOnly ByLevelColor As Integer = ByLevel, ByCellColor As Integer = ByCell
+    Public ReadOnly ByLevelLineWeight As Integer = ByLevel, ByCellLineWeight As Integer = ByCell
     Public ReadOnly ByLevelLineStyle As New LineStyle With {.Name = "ByLevel"}
     Public ReadOnly ByCellLineStyle As New LineStyle With {.Name = "ByCell"}
     Public ReadOnly ActiveDesignFile As New DesignFile
@@ -22,7 +24,7 @@ Public Class Application
         Visible = File.Exists(Design)
         If Not Visible Then Return
         For Each Record As String In File.ReadAllLines(Design)
-            Dim f() As String = Record.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim f() As String = Fields(Record)
             If f.Length = 0 Then Continue For
             Select Case f(0)
                 Case "unit"
@@ -45,7 +47,7 @@ Public Class Application
                 Case "complexstring", "complexshape"
                     Dim Parts As New List(Of Element)
                     For Each Part As String In String.Join(" ", f.Skip(1)).Split("|"c)
-                        Parts.Add(New LineElement With {.Points = Points(Part.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))})
+                        Parts.Add(New LineElement With {.Points = Points(Fields(Part))})
                     Next
                     Dim Complex As ComplexStringElement = If(f(0) = "complexstring", New ComplexStringElement, New ComplexShapeElement)
                     Complex.Components = Parts.ToArray()
@@ -91,17 +93,21 @@ Public Class Application
         Return Double.Parse(Text, CultureInfo.InvariantCulture)
     End Function
 
-    Friend Shared Function Points(ByVal Fields As IEnumerable(Of String)) As Point3d()
-        Return Fields.Select(Function(xy) New Point3d With {.X = Number(xy.Split(","c)(0)), .Y = Number(xy.Split(","c)(1))}).ToArray()
+    Private Shared Function Fields(ByVal Text As String) As String()
+        Return Text.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
-    ' Colours and weights: a number, or the by-level (-1) and by-cell (-2) values by name.
+    Friend Shared Function Points(ByVal Fields As IEnumerable(Of String)) As Point3d()
+        Return Fields.Select(Function(Field) Field.Split(","c)).Select(Function(xy) New Point3d With {.X = Number(xy(0)), .Y = Number(xy(1))}).ToArray()
+    End Function
+
+    ' Colours and weights: a number, or the by-level and by-cell values by name.
     Friend Shared Function Symbol(ByVal Text As String) As Integer
-        Return If(Text = "ByLevel", -1, If(Text = "ByCell", -2, CInt(Text)))
+        Return If(Text = "ByLevel", ByLevel, If(Text = "ByCell", ByCell, CInt(Text)))
     End Function
 
     Friend Shared Function Symbol(ByVal Value As Integer) As String
-        Return If(Value = -1, "ByLevel", If(Value = -2, "ByCell", Value.ToString(CultureInfo.InvariantCulture)))
+        Return If(Value = ByLevel, "ByLevel", If(Value = ByCell, "ByCell", Value.ToString(CultureInfo.InvariantCulture)))
     End Function
 End Class
 

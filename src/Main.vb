@@ -325,8 +325,8 @@ Public Class Main
         Dim VertPoint() As MicroStationDGN.Point3d
 
         ' VertArray starts with one spare slot and grows by each component's vertex count. The
-        ' spare slot is trimmed at the end. For example, two 2-vertex lines give 1→3→5 slots, 4
-        ' filled, trimmed to 4. Shared end points stay doubled.
+        ' spare slot is trimmed at the end. A shared end point is kept once. For example, two
+        ' 2-vertex lines joined end to start give 1→3→5→4 slots, 3 filled, trimmed to 3.
         ElmEnum = cString.Drop
 
         Do Until ElmEnum.MoveNext = False
@@ -340,8 +340,12 @@ Public Class Main
             Array.Resize(VertArray, VertArray.Length + VertPoint.Length)
 
             For j = 0 To VertPoint.GetUpperBound(0)
-                VertArray(i) = VertPoint(j)
-                i += 1
+                If (i > 0) AndAlso ((VertArray(i - 1).X = VertPoint(j).X) And (VertArray(i - 1).Y = VertPoint(j).Y)) Then
+                    Array.Resize(VertArray, VertArray.Length - 1)
+                Else
+                    VertArray(i) = VertPoint(j)
+                    i += 1
+                End If
             Next
         Loop
 

@@ -131,7 +131,7 @@ Public Class Settings
 
             Else
 
-                If Not Me.cboLevel.FindStringExact(My.Settings.Level) > 0 Then
+                If Not Me.cboLevel.FindStringExact(My.Settings.Level) >= 0 Then
                     Me.cboLevel.BackColor = Color.Yellow
                     ' A saved level missing from the list switches the form to active attributes.
                     ' This raises CheckedChanged, which saves IsActive and re-reads nested inside
@@ -141,7 +141,7 @@ Public Class Settings
                     Me.cboLevel.Text = My.Settings.Level
                 End If
 
-                If Not Me.cboLStyle.FindStringExact(My.Settings.LStyle) > 0 Then
+                If Not Me.cboLStyle.FindStringExact(My.Settings.LStyle) >= 0 Then
                     Me.cboLStyle.BackColor = Color.Yellow
                 Else
                     Me.cboLStyle.Text = My.Settings.LStyle

@@ -60,12 +60,12 @@ Public Class SettingsTests
         Saved.IsActive = False
         Saved.Level = "A"
         Saved.Color = "12"
-        Saved.LStyle = "S1"
+        Saved.LStyle = "ByCell"
         Saved.Weight = "ByCell"
         Saved.FillMode = "べた塗り"
         Saved.FillColor = "ByLevel"
         Using Form = Open(Records), Shown = Detail(Form)
-            Assert.Equal("A 12 S1 ByCell べた塗り ByLevel", Texts(Shown))
+            Assert.Equal("A 12 ByCell ByCell べた塗り ByLevel", Texts(Shown))
             Shown.cboColor.SelectedIndex = 9
             Assert.Equal("7", Saved.Color)
         End Using

@@ -98,7 +98,8 @@ Public Class Main
         Dim VertArray As Array
 
         ' Each case must produce a plain line, because the loop below walks its vertices and
-        ' measures distances along it.
+        ' measures distances along it. A complex element with a component that isn't a line
+        ' gives Nothing and gets no circles.
         Select Case Element.Type
             Case MicroStationDGN.MsdElementType.msdElementTypeShape
                 VertArray = CType(Element.AsShapeElement.GetVertices, MicroStationDGN.Point3d())
@@ -110,6 +111,7 @@ Public Class Main
             Case Else
                 LineElm = Element.AsLineElement
         End Select
+        If LineElm Is Nothing Then Exit Sub
 
         ' Template only, never added to the model. Each placed circle is built from the previous
         ' one, so this symbology is carried to all of them.

@@ -47,7 +47,13 @@ Public Class Application
                 Case "complexstring", "complexshape"
                     Dim Parts As New List(Of Element)
                     For Each Part As String In String.Join(" ", f.Skip(1)).Split("|"c)
-                        Parts.Add(New LineElement With {.Points = Points(Fields(Part))})
+                        Dim p() As String = Fields(Part)
+                        ' A component that isn't a line is given as a circle record, such as "arc 5,0 1".
+                        If p(0).Contains(",") Then
+                            Parts.Add(New LineElement With {.Points = Points(p)})
+                        Else
+                            Parts.Add(New EllipseElement With {.Points = Points(p.Skip(1).Take(1)), .Radius = Number(p(2))})
+                        End If
                     Next
                     Dim Complex As ComplexStringElement = If(f(0) = "complexstring", New ComplexStringElement, New ComplexShapeElement)
                     Complex.Components = Parts.ToArray()

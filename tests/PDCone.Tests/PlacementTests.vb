@@ -21,6 +21,7 @@ Public Class PlacementTests
     <InlineData("complexstring 0,0 4,0 | 4,0 4,4", 2, "0,0 2,0 4,0 4,2 4,4")>
     <InlineData("complexshape 0,0 4,0 | 4,0 4,4 | 4,4 0,0", 4, "0,0 4,0 4,4")>
     <InlineData("ellipse 9,9 1;line 0,0 2,0", 1, "0,0 1,0 2,0")>
+    <InlineData("complexstring 0,0 4,0 | arc 4,0 1;line 0,0 2,0", 1, "0,0 1,0 2,0")>
     <InlineData("line 0,0 7.5,0", 3, "0,0 3.75,0 7.5,0")>
     Public Sub FollowsTheRulesOfEachElement(ByVal Records As String, ByVal Space As Double, ByVal Expected As String)
         Assert.Equal(Expected, Centres(PlaceOn(Records, Space)))

@@ -3,6 +3,8 @@ Imports MicroStationDGN
 Public Class Settings
 
     Private TMPApp As Application
+    ' True while ReadSettings shows the active attributes, so the handlers don't store them.
+    Private ActiveFlag As Boolean = False
 
     Private Sub Settings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -86,8 +88,9 @@ Public Class Settings
             Me.chkIsActive.Checked = My.Settings.IsActive
 
             If Me.chkIsActive.Checked Then
-                ' Setting Text here raises SelectedIndexChanged, so the active attributes are
-                ' written into My.Settings and replace the saved choices.
+                ' Setting Text here raises SelectedIndexChanged. ActiveFlag keeps the active
+                ' attributes out of My.Settings, so the saved choices stay.
+                ActiveFlag = True
                 Me.cboLevel.Text = TMPApp.ActiveSettings.Level.Name
 
                 buf = TMPApp.ActiveSettings.Color
@@ -135,8 +138,10 @@ Public Class Settings
                     Me.cboLevel.BackColor = Color.Yellow
                     ' A saved level missing from the list switches the form to active attributes.
                     ' This raises CheckedChanged, which saves IsActive and re-reads nested inside
-                    ' this call.
+                    ' this call. The active level shown then replaces the missing one.
                     Me.chkIsActive.Checked = True
+                    My.Settings.Level = Me.cboLevel.Text
+                    Exit Sub
                 Else
                     Me.cboLevel.Text = My.Settings.Level
                 End If
@@ -165,43 +170,45 @@ Public Class Settings
             ' Any failure, including a COM call, ends here, and the lists may be only partly set.
             MessageBox.Show("PowerDraftが起動していません", Me.Text, MessageBoxButtons.OK)
         End Try
+        ActiveFlag = False
 
     End Sub
 
     Private Sub cboLevel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboLevel.SelectedIndexChanged
 
-        ' Every selection change, including those made in code, is stored at once.
-        My.Settings.Level = Me.cboLevel.Text
+        ' Every selection change, including those made in code, is stored at once, but not the
+        ' active attributes that ReadSettings shows.
+        If ActiveFlag = False Then My.Settings.Level = Me.cboLevel.Text
 
     End Sub
 
     Private Sub cboColor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboColor.SelectedIndexChanged
 
-        My.Settings.Color = Me.cboColor.Text
+        If ActiveFlag = False Then My.Settings.Color = Me.cboColor.Text
 
     End Sub
 
     Private Sub cboLStyle_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboLStyle.SelectedIndexChanged
 
-        My.Settings.LStyle = Me.cboLStyle.Text
+        If ActiveFlag = False Then My.Settings.LStyle = Me.cboLStyle.Text
 
     End Sub
 
     Private Sub cboWeight_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWeight.SelectedIndexChanged
 
-        My.Settings.Weight = Me.cboWeight.Text
+        If ActiveFlag = False Then My.Settings.Weight = Me.cboWeight.Text
 
     End Sub
 
     Private Sub cboFillMode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFillMode.SelectedIndexChanged
 
-        My.Settings.FillMode = Me.cboFillMode.Text
+        If ActiveFlag = False Then My.Settings.FillMode = Me.cboFillMode.Text
 
     End Sub
 
     Private Sub cboFillColor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFillColor.SelectedIndexChanged
 
-        My.Settings.FillColor = Me.cboFillColor.Text
+        If ActiveFlag = False Then My.Settings.FillColor = Me.cboFillColor.Text
 
     End Sub
 

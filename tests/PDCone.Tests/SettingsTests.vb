@@ -46,12 +46,14 @@ Public Class SettingsTests
     Public Sub ASavedLevelTheDesignLacksTurnsYellowAndSwitchesToTheActiveAttributes()
         Saved.IsActive = False
         Saved.Level = "Gone"
+        Saved.Color = "12"
         Using Form = Open(Records), Shown = Detail(Form)
             Assert.Equal(Color.Yellow, Shown.cboLevel.BackColor)
             Assert.True(Shown.chkIsActive.Checked)
             Assert.True(Saved.IsActive)
             Assert.Equal("B 7 S2 3 縁取り 9", Texts(Shown))
             Assert.Equal("B", Saved.Level)
+            Assert.Equal("12", Saved.Color)
         End Using
     End Sub
 
@@ -65,6 +67,9 @@ Public Class SettingsTests
         Saved.FillMode = "べた塗り"
         Saved.FillColor = "ByLevel"
         Using Form = Open(Records), Shown = Detail(Form)
+            Assert.Equal("A 12 ByCell ByCell べた塗り ByLevel", Texts(Shown))
+            Shown.chkIsActive.Checked = True
+            Shown.chkIsActive.Checked = False
             Assert.Equal("A 12 ByCell ByCell べた塗り ByLevel", Texts(Shown))
             Shown.cboColor.SelectedIndex = 9
             Assert.Equal("7", Saved.Color)

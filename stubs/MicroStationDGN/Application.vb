@@ -52,7 +52,7 @@ Public Class Application
                         If p(0).Contains(",") Then
                             Parts.Add(New LineElement With {.Points = Points(p)})
                         Else
-                            Parts.Add(New EllipseElement With {.Points = Points(p.Skip(1).Take(1)), .Radius = Number(p(2))})
+                            Parts.Add(Circle(p))
                         End If
                     Next
                     Dim Complex As ComplexStringElement = If(f(0) = "complexstring", New ComplexStringElement, New ComplexShapeElement)
@@ -60,7 +60,7 @@ Public Class Application
                     Complex.Points = Parts.SelectMany(Function(p) p.Points).ToArray()
                     Elements.Add(Complex)
                 Case Else
-                    Elements.Add(New EllipseElement With {.Points = Points(f.Skip(1).Take(1)), .Radius = Number(f(2))})
+                    Elements.Add(Circle(f))
             End Select
         Next
     End Sub
@@ -105,6 +105,11 @@ Public Class Application
 
     Friend Shared Function Points(ByVal Fields As IEnumerable(Of String)) As Point3d()
         Return Fields.Select(Function(Field) Field.Split(","c)).Select(Function(xy) New Point3d With {.X = Number(xy(0)), .Y = Number(xy(1))}).ToArray()
+    End Function
+
+    ' A circle record's fields: its name, centre and radius.
+    Private Shared Function Circle(ByVal Fields As String()) As EllipseElement
+        Return New EllipseElement With {.Points = Points(Fields.Skip(1).Take(1)), .Radius = Number(Fields(2))}
     End Function
 
     ' Colours and weights: a number, or the by-level and by-cell values by name.

@@ -34,8 +34,7 @@ Public Class Main
     End Sub
 
     Private Sub btnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSettings.Click
-        Dim Pnt As New Point
-        Pnt = Me.Location
+        Dim Pnt As Point = Me.Location
         Pnt.Y += Me.Size.Height
         ' Opens the Settings window, or moves it if it is already open, so its top-left sits just
         ' below this form.
@@ -73,7 +72,6 @@ Public Class Main
     Public Sub LocateFailed() Implements MicroStationDGN.ILocateCommandEvents.LocateFailed
         ' Restarts the locate, so a missed pick keeps the tool active.
         MSApp.CommandState.StartLocate(Me)
-        Exit Sub
     End Sub
 
     Public Sub LocateFilter(ByVal Element As MicroStationDGN._Element, ByRef Point As MicroStationDGN.Point3d, ByRef Accepted As Boolean) Implements MicroStationDGN.ILocateCommandEvents.LocateFilter
@@ -82,7 +80,6 @@ Public Class Main
         Dim LineElm As MicroStationDGN.LineElement
         Dim KaniElm As MicroStationDGN.Element
         Dim VertElm(2) As MicroStationDGN.Point3d
-        Dim ElmLength As Double = 0
         Dim KaniLength As Double
         Dim Counter As Integer
         Dim r As Double

@@ -78,18 +78,18 @@ Public Class Main
         ' Placement happens here, at filter time, every time an element passes the locate
         ' criteria. Accept is empty and Accepted is never set.
         Dim LineElm As MicroStationDGN.LineElement
-        Dim KaniElm As MicroStationDGN.Element
+        Dim TemplateElm As MicroStationDGN.Element
         Dim VertElm(2) As MicroStationDGN.Point3d
-        Dim KaniLength As Double
+        Dim SegmentLength As Double
         Dim Counter As Integer
         Dim r As Double
-        Dim KaniSpace As Integer = 0
+        Dim CircleCount As Integer = 0
         Dim RetCount As Integer = 0
         Dim j As Double
         Dim Segments(2) As Double
         Dim Origin3D As MicroStationDGN.Point3d
         Dim ColorInt As Integer = 0
-        Dim KaniEllipse As MicroStationDGN.EllipseElement
+        Dim CircleElm As MicroStationDGN.EllipseElement
         Dim Fill As MicroStationDGN.MsdFillMode
 
         Dim VertArray As Array
@@ -112,45 +112,45 @@ Public Class Main
 
         ' Template only, never added to the model. Each placed circle is built from the previous
         ' one, so this symbology is carried to all of them.
-        KaniElm = MSApp.CreateEllipseElement2(Nothing, Point, My.Settings.Radius, My.Settings.Radius, MSApp.Matrix3dIdentity, MicroStationDGN.MsdFillMode.msdFillModeUseActive)
+        TemplateElm = MSApp.CreateEllipseElement2(Nothing, Point, My.Settings.Radius, My.Settings.Radius, MSApp.Matrix3dIdentity, MicroStationDGN.MsdFillMode.msdFillModeUseActive)
 
         If My.Settings.IsActive = True Then
-            KaniElm.Level = MSApp.ActiveSettings.Level
-            KaniElm.Color = MSApp.ActiveSettings.Color
-            KaniElm.LineStyle = MSApp.ActiveSettings.LineStyle
-            KaniElm.LineWeight = MSApp.ActiveSettings.LineWeight
+            TemplateElm.Level = MSApp.ActiveSettings.Level
+            TemplateElm.Color = MSApp.ActiveSettings.Color
+            TemplateElm.LineStyle = MSApp.ActiveSettings.LineStyle
+            TemplateElm.LineWeight = MSApp.ActiveSettings.LineWeight
             ColorInt = MSApp.ActiveSettings.FillColor
             Fill = MSApp.ActiveSettings.FillMode
         Else
-            KaniElm.Level = MSApp.ActiveDesignFile.Levels.Item(My.Settings.Level)
+            TemplateElm.Level = MSApp.ActiveDesignFile.Levels.Item(My.Settings.Level)
 
             ' Any other value is a colour number. Line style and weight below work the same way,
             ' the line style by its name in the design.
             Select Case My.Settings.Color
                 Case "ByCell"
-                    KaniElm.Color = MSApp.ByCellColor
+                    TemplateElm.Color = MSApp.ByCellColor
                 Case "ByLevel"
-                    KaniElm.Color = MSApp.ByLevelColor
+                    TemplateElm.Color = MSApp.ByLevelColor
                 Case Else
-                    KaniElm.Color = CType(My.Settings.Color, Integer)
+                    TemplateElm.Color = CType(My.Settings.Color, Integer)
             End Select
 
             Select Case My.Settings.LStyle
                 Case "ByCell"
-                    KaniElm.LineStyle = MSApp.ByCellLineStyle
+                    TemplateElm.LineStyle = MSApp.ByCellLineStyle
                 Case "ByLevel"
-                    KaniElm.LineStyle = MSApp.ByLevelLineStyle
+                    TemplateElm.LineStyle = MSApp.ByLevelLineStyle
                 Case Else
-                    KaniElm.LineStyle = MSApp.ActiveDesignFile.LineStyles.Item(My.Settings.LStyle)
+                    TemplateElm.LineStyle = MSApp.ActiveDesignFile.LineStyles.Item(My.Settings.LStyle)
             End Select
 
             Select Case My.Settings.Weight
                 Case "ByCell"
-                    KaniElm.LineWeight = MSApp.ByCellLineWeight
+                    TemplateElm.LineWeight = MSApp.ByCellLineWeight
                 Case "ByLevel"
-                    KaniElm.LineWeight = MSApp.ByLevelLineWeight
+                    TemplateElm.LineWeight = MSApp.ByLevelLineWeight
                 Case Else
-                    KaniElm.LineWeight = CType(My.Settings.Weight, Integer)
+                    TemplateElm.LineWeight = CType(My.Settings.Weight, Integer)
             End Select
 
             ' Any other fill color setting is a colour number.
@@ -187,36 +187,36 @@ Public Class Main
             If (Element.Type = MicroStationDGN.MsdElementType.msdElementTypeShape Or _
                 Element.Type = MicroStationDGN.MsdElementType.msdElementTypeComplexShape) _
                 And Counter = LineElm.VerticesCount - 1 Then
-                KaniLength = LineElm.Length - Segments(0)
+                SegmentLength = LineElm.Length - Segments(0)
             Else
-                KaniLength = Segments(1) - Segments(0)
-                If KaniLength < 0 Then
+                SegmentLength = Segments(1) - Segments(0)
+                If SegmentLength < 0 Then
                     Segments(0) = 0
-                    KaniLength = Segments(1)
+                    SegmentLength = Segments(1)
                 End If
             End If
 
             ' Math.Round rounds halves to even. For example, 7.5 / 3 = 2.5 gives 2 circles, spaced
             ' 3.75 apart.
-            KaniSpace = CType(Math.Round(KaniLength / My.Settings.Space), Integer)
+            CircleCount = CType(Math.Round(SegmentLength / My.Settings.Space), Integer)
 
             ' A segment shorter than half the spacing still gets one circle at its start.
-            If KaniSpace = 0 Then KaniSpace = 1
+            If CircleCount = 0 Then CircleCount = 1
 
-            j = KaniLength / KaniSpace
+            j = SegmentLength / CircleCount
 
             r = 0
             ' Circles go at the segment start and inner points, never at the segment end. The next
             ' segment's start covers that point.
-            Do While KaniSpace > 0
+            Do While CircleCount > 0
                 Origin3D = LineElm.PointAtDistance(Segments(0) + r)
-                KaniEllipse = MSApp.CreateEllipseElement2(KaniElm, Origin3D, My.Settings.Radius, My.Settings.Radius, MSApp.Matrix3dIdentity, Fill)
-                KaniEllipse.FillColor = ColorInt
-                KaniElm = KaniEllipse
+                CircleElm = MSApp.CreateEllipseElement2(TemplateElm, Origin3D, My.Settings.Radius, My.Settings.Radius, MSApp.Matrix3dIdentity, Fill)
+                CircleElm.FillColor = ColorInt
+                TemplateElm = CircleElm
 
-                MSApp.ActiveModelReference.AddElement(KaniElm)
+                MSApp.ActiveModelReference.AddElement(TemplateElm)
 
-                KaniSpace -= 1
+                CircleCount -= 1
                 RetCount += 1
                 r += j
             Loop
@@ -229,11 +229,11 @@ Public Class Main
             (Not (Element.Type = MicroStationDGN.MsdElementType.msdElementTypeComplexShape)) Then
             RetCount += 1
 
-            KaniEllipse = MSApp.CreateEllipseElement2(KaniElm, LineElm.EndPoint, My.Settings.Radius, My.Settings.Radius, MSApp.Matrix3dIdentity, Fill)
-            KaniEllipse.FillColor = ColorInt
-            KaniElm = KaniEllipse
+            CircleElm = MSApp.CreateEllipseElement2(TemplateElm, LineElm.EndPoint, My.Settings.Radius, My.Settings.Radius, MSApp.Matrix3dIdentity, Fill)
+            CircleElm.FillColor = ColorInt
+            TemplateElm = CircleElm
 
-            MSApp.ActiveModelReference.AddElement(KaniElm)
+            MSApp.ActiveModelReference.AddElement(TemplateElm)
         End If
 
         MSApp.ShowTempMessage(MicroStationDGN.MsdStatusBarArea.msdStatusBarAreaLeft, CType(RetCount, String) & "個のコーンを配置しました")

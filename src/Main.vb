@@ -214,7 +214,7 @@ Public Class Main
                 CircleElm.FillColor = ColorInt
                 TemplateElm = CircleElm
 
-                MSApp.ActiveModelReference.AddElement(TemplateElm)
+                MSApp.ActiveModelReference.AddElement(CircleElm)
 
                 CircleCount -= 1
                 RetCount += 1
@@ -233,7 +233,7 @@ Public Class Main
             CircleElm.FillColor = ColorInt
             TemplateElm = CircleElm
 
-            MSApp.ActiveModelReference.AddElement(TemplateElm)
+            MSApp.ActiveModelReference.AddElement(CircleElm)
         End If
 
         MSApp.ShowTempMessage(MicroStationDGN.MsdStatusBarArea.msdStatusBarAreaLeft, CType(RetCount, String) & "個のコーンを配置しました")
